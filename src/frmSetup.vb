@@ -83,10 +83,6 @@ Partial Public Class frmSetup
     ''' </summary>
     Dim LockingAppPath As String = Application.StartupPath + "\CursorLock.exe"
 
-    ' Needed for self-test
-    Public Declare Function PostThreadMessage Lib "user32" Alias "PostThreadMessageA" (ByVal idThread As Integer, ByVal Msg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
-    Public Declare Function ClipCursor Lib "user32" (ByVal lpRect As Long) As Long
-
     ''' <summary>
     ''' Windows Forms needs a single-threaded apartment. Without it, the open and save file dialogs
     ''' fail.
