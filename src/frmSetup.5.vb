@@ -79,8 +79,9 @@ Partial Public Class frmSetup
                 prThread = SelfTestLockProc.Threads(i)
                 ' The stop request goes to every thread of the lock process, because this code
                 ' does not know which thread reads posted messages. Message 786 with wParam 4 is
-                ' what the lock program is expected to act on.
-                PostThreadMessage(prThread.Id, 786, 4, 0)
+                ' what the lock program is expected to act on. Mono lists another process's threads
+                ' without their objects, and those are passed over.
+                If prThread IsNot Nothing Then PostThreadMessage(prThread.Id, 786, 4, 0)
             Next
 
             Dim numAttempts As Integer

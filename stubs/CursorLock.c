@@ -21,6 +21,7 @@ int main(int argc, char **argv) {
     }
     fprintf(log, "\n");
     fclose(log);
+    fclose(stdin), fclose(stdout), fclose(stderr); /* a window program holds no console */
     while (wait) pause();
     return 0;
 }
