@@ -32,29 +32,30 @@ Module Setup
     End Sub
 
     ''' <summary>
-    ''' Runs an action that opens a modal window (a message box or a file dialog) and answers it as a
-    ''' user would: types the text, if any, into the box that has the focus, then presses the
-    ''' window's OK button, or its Cancel button. Gives back the window's title, and its message if it
-    ''' shows one.
+    ''' Runs an action that opens modal windows (message boxes and file dialogs) and answers each in
+    ''' turn as a user would: types its answer, if not empty, into the box that has the focus and
+    ''' presses the window's OK button, or its Cancel button for a Nothing answer. Gives back, for
+    ''' each window, its title and the message it showed or the text its box held before typing. A
+    ''' window beyond the answers given is closed with its OK button.
     ''' </summary>
-    Function Answer(ByVal action As Action, Optional ByVal typed As String = Nothing, Optional ByVal cancel As Boolean = False) As String
-        Dim title As String = Nothing
+    Function Answer(ByVal action As Action, ByVal ParamArray answers() As String) As String()
+        Dim shown As New List(Of String)
+        Dim answered As New List(Of Form)
         Dim timer As New Timer() With {.Interval = 200}
         AddHandler timer.Tick, Sub()
-                                   Dim dialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) Not TypeOf f Is frmSetup)
+                                   Dim dialog As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) Not TypeOf f Is frmSetup And Not answered.Contains(f))
                                    If dialog Is Nothing Then Return
-                                   timer.Stop()
+                                   answered.Add(dialog)
                                    Dim message As FieldInfo = dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                                   title = dialog.Text & If(message Is Nothing, "", ": " & message.GetValue(dialog))
-                                   If typed IsNot Nothing Then dialog.ActiveControl.Text = typed
-                                   Dim button As IButtonControl = If(cancel, dialog.CancelButton, dialog.AcceptButton)
-                                   If button Is Nothing Then button = CType(dialog.ActiveControl, IButtonControl)
-                                   button.PerformClick()
+                                   shown.Add(dialog.Text & ": " & If(message Is Nothing, dialog.ActiveControl.Text, message.GetValue(dialog)))
+                                   Dim typed As String = If(shown.Count > answers.Length, "", answers(shown.Count - 1))
+                                   If Len(typed) > 0 Then dialog.ActiveControl.Text = typed
+                                   CType(If(typed Is Nothing, dialog.CancelButton, If(dialog.AcceptButton, dialog.ActiveControl)), IButtonControl).PerformClick()
                                End Sub
         timer.Start()
         action()
         timer.Dispose()
-        Return title
+        Return shown.ToArray()
     End Function
 
     ''' <summary>Clicks a check box, option or button, as the mouse does.</summary>
