@@ -68,9 +68,11 @@ static int save(Ini *ini, const char *file) {
 /* The name between the brackets of a section line, copied to out; 0 for any other line. */
 static int section_name(const char *line, char *out, size_t size) {
     const char *end = strchr(line, ']');
+    char *name;
     if (line[0] != '[' || !end) return 0;
     snprintf(out, size, "%.*s", (int)(end - line - 1), line + 1);
-    trim(out);
+    name = trim(out);
+    memmove(out, name, strlen(name) + 1);
     return 1;
 }
 
@@ -78,7 +80,7 @@ static int find_section(Ini *ini, const char *section) {
     char name[1024];
     int i;
     for (i = 0; i < ini->n; i++)
-        if (section_name(ini->line[i], name, sizeof name) && strcasecmp(trim(name), section) == 0) return i;
+        if (section_name(ini->line[i], name, sizeof name) && strcasecmp(name, section) == 0) return i;
     return -1;
 }
 
