@@ -67,8 +67,9 @@ Public Class LockProgramTests
 
         Dim watch As Stopwatch = Stopwatch.StartNew()
         Click(frm.chkSelfTest)
-        Assert.Equal(0, LockPrograms())
         Assert.InRange(watch.ElapsedMilliseconds, 0, 2000)
+        Pump(200)
+        Assert.Equal(0, LockPrograms())
 
         Click(frm.chkSelfTest)
         Pump(300)
