@@ -91,6 +91,14 @@ static int section_end(Ini *ini, int start) {
     return i;
 }
 
+/* Appends "[section]" at the end of the file; gives back its line. */
+static int add_section(Ini *ini, const char *section) {
+    char header[1024];
+    snprintf(header, sizeof header, "[%s]", section);
+    insert(ini, ini->n, header);
+    return ini->n - 1;
+}
+
 /* Splits a "key=value" line into its trimmed key and value; 0 for a comment or a line without "=". */
 static int split_entry(const char *line, char *key, char **value, char *copy, size_t size) {
     char *eq;
@@ -157,11 +165,7 @@ int WritePrivateProfileStringA(const char *section, const char *key, const char 
             insert(&ini, at, entry);
         }
     } else if (value) {
-        if (start < 0) {
-            snprintf(entry, sizeof entry, "[%s]", section);
-            insert(&ini, ini.n, entry);
-            start = ini.n - 1;
-        }
+        if (start < 0) start = add_section(&ini, section);
         at = section_end(&ini, start);
         while (at - 1 > start && *ini.line[at - 1] == 0) at--;
         snprintf(entry, sizeof entry, "%s=%s", key, value);
@@ -184,9 +188,9 @@ int GetPrivateProfileSectionNamesA(char *buf, int size, const char *file) {
 int GetPrivateProfileSectionA(const char *section, char *buf, int size, const char *file) {
     Ini ini = load(file);
     char copy[4096], key[1024], entry[8192], *value;
-    int i, start = find_section(&ini, section), pos = 0;
+    int i, start = find_section(&ini, section), end = start < 0 ? 0 : section_end(&ini, start), pos = 0;
     if (size > 1) buf[0] = buf[1] = 0;
-    for (i = start + 1; start >= 0 && i < section_end(&ini, start) && size > 1; i++)
+    for (i = start + 1; i < end && size > 1; i++)
         if (split_entry(ini.line[i], key, &value, copy, sizeof copy)) {
             snprintf(entry, sizeof entry, "%s=%s", key, value);
             put_item(buf, size, &pos, entry);
@@ -197,13 +201,8 @@ int GetPrivateProfileSectionA(const char *section, char *buf, int size, const ch
 
 int WritePrivateProfileSectionA(const char *section, const char *entries, const char *file) {
     Ini ini = load(file);
-    char entry[1024];
     int start = find_section(&ini, section), at;
-    if (start < 0) {
-        snprintf(entry, sizeof entry, "[%s]", section);
-        insert(&ini, ini.n, entry);
-        start = ini.n - 1;
-    }
+    if (start < 0) start = add_section(&ini, section);
     erase(&ini, start + 1, section_end(&ini, start));
     for (at = start + 1; entries && *entries; entries += strlen(entries) + 1) insert(&ini, at++, entries);
     if (!entries) erase(&ini, start, start + 1);
