@@ -411,6 +411,11 @@ Partial Public Class frmSetup
 
 
     Sub ResetModeLabel(ByVal state As Object)
+        ' The mode timer calls this from a pool thread; the label is changed on the form's thread.
+        If InvokeRequired Then
+            BeginInvoke(TimerFunc, state)
+            Return
+        End If
         Try
             ' Cancels any pending revert first. Change throws if the timer is Nothing or already
             ' disposed, and that is ignored.

@@ -119,6 +119,11 @@ Partial Public Class frmSetup
     ''' "cursorlock" process remains, for example when the user closes the lock program.
     ''' </summary>
     Public Sub QuerySelfTest(ByVal state As Object)
+        ' The check runs again on the form's thread, which owns the box and SelfTestLockProc.
+        If InvokeRequired Then
+            BeginInvoke(SelfTestTimerFunc, state)
+            Return
+        End If
         Dim procs() As Process
         procs = Process.GetProcessesByName("cursorlock")
         If procs.Length = 0 Then

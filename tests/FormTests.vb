@@ -72,6 +72,12 @@ Public Class FormTests
             Click(mode.Key)
             Assert.Equal(mode.Value, frm.lblMode.Text & " " & frm.fraStandard.Enabled & " " & frm.fraProgram.Enabled)
         Next
+        Dim revertedOn As Integer
+        AddHandler frm.lblMode.TextChanged, Sub() revertedOn = Threading.Thread.CurrentThread.ManagedThreadId
+        Raise(frm.optModeUnlock, "OnMouseEnter", EventArgs.Empty)
+        Raise(frm.optModeUnlock, "OnMouseLeave", EventArgs.Empty)
+        Pump(800)
+        Assert.Equal("Program Mode " & Threading.Thread.CurrentThread.ManagedThreadId, frm.lblMode.Text & " " & revertedOn)
     End Sub
 
     Sub Press(ByVal box As frmSetup.HotkeyTextBox, ByVal msg As Integer, ByVal key As Keys)

@@ -73,9 +73,12 @@ Public Class LockProgramTests
 
         Click(frm.chkSelfTest)
         Pump(300)
+        Dim uncheckedOn As Integer
+        AddHandler frm.chkSelfTest.CheckedChanged, Sub() uncheckedOn = Threading.Thread.CurrentThread.ManagedThreadId
         Process.GetProcessesByName("cursorlock")(0).Kill()
         Pump(1000)
         Assert.False(frm.chkSelfTest.Checked)
+        Assert.Equal(Threading.Thread.CurrentThread.ManagedThreadId, uncheckedOn)
         Assert.Equal(2, LoggedStarts().Length)
     End Sub
 End Class
