@@ -167,6 +167,11 @@ Partial Public Class frmSetup
                     If wParam = 18 Then ' ALT
                         AltMod = True
                         HotkeyLocked = False
+                    Else
+                        ' Any other key pressed while ALT is held is recorded as a key-down.
+                        m.Msg = WM_KEYDOWN
+                        WndProc(m)
+                        Return
                     End If
 
 
