@@ -650,7 +650,7 @@ Partial Public Class frmSetup
                     CreateProgramShortcut()
                 End If
             End If
-        ElseIf optModeUser.Checked Then
+        ElseIf optModeUser.Checked Or optModeUserStrict.Checked Then
             If CheckStandardOptions() = True Then
                 CreateUserShortcut()
             End If

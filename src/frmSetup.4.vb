@@ -88,8 +88,8 @@ Partial Public Class frmSetup
         Dim ShortcutName As String
 
         ' This is only a warning and the shortcut is still created. The cycle-mode hotkey is not
-        ' part of this check.
-        If txtCloseLockProgramHotkey.Text.Length = 0 And txtToggleLockHotkey.Text.Length = 0 Then
+        ' part of this check, and strict user mode, which has no hotkeys, is not warned.
+        If optModeUser.Checked And txtCloseLockProgramHotkey.Text.Length = 0 And txtToggleLockHotkey.Text.Length = 0 Then
             MsgBox("User mode requires hotkeys to be defined for program interaction, but none have been defined. Default hotkeys will be used until the user defines their own.", MsgBoxStyle.Information, "No Hotkeys Defined")
         End If
 

@@ -46,6 +46,10 @@ Public Class ShortcutTests
         Assert.Equal(New String() {"No Hotkeys Defined: User mode requires hotkeys to be defined for program interaction, but none have been defined. Default hotkeys will be used until the user defines their own.",
                                    "Create Shortcut: Cursor Lock (User Mode).lnk"}, Answer(AddressOf frm.cmdShortcut.PerformClick, "", link))
         AssertLink(link, " /I", Application.StartupPath & "\CursorLock.exe, 0", "Cursor Lock (User Mode)")
+        Click(frm.optModeUserStrict)
+        link = Path.Combine(Folder, "strict.lnk")
+        Assert.Equal(New String() {"Create Shortcut: Cursor Lock (User Mode).lnk"}, Answer(AddressOf frm.cmdShortcut.PerformClick, link))
+        AssertLink(link, " /S", Application.StartupPath & "\CursorLock.exe, 0", "Cursor Lock (User Mode)")
     End Sub
 
     <Fact>
