@@ -6,7 +6,7 @@ Module KeysToString
     ''' </summary>
     Public Function KeycodeToKeyString(ByVal Keycode As Integer) As String
         Dim res As String
-        ' Cases match by value, so their order has no effect, as with 226 placed before 192; each
+        ' Cases match by value, so their order has no effect, as with 144 placed after 222; each
         ' code may appear in only one case, since a later duplicate would never be reached.
         Select Case Keycode
             Case 8
@@ -195,7 +195,7 @@ Module KeysToString
                 res = "-"
             Case 190
                 res = "."
-            Case 226
+            Case 191
                 res = "/"
             Case 192
                 res = "`"

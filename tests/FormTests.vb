@@ -131,7 +131,7 @@ Public Class FormTests
     <Fact>
     Public Sub KeycodesGetTheirNamesOrTheirNumber()
         Dim names As New Dictionary(Of Integer, String) From {{8, "Backspace"}, {27, "Esc"}, {48, "0"}, {65, "A"}, {93, "App Key"}, {107, "Num Plus"},
-                                                              {116, "F5"}, {127, "F16"}, {192, "`"}, {220, "\"}, {226, "/"}, {145, "Scroll Lock"}, {255, "255"}, {131137, "131137"}}
+                                                              {116, "F5"}, {127, "F16"}, {192, "`"}, {220, "\"}, {191, "/"}, {226, "226"}, {145, "Scroll Lock"}, {255, "255"}, {131137, "131137"}}
         Assert.Equal(names.Values, names.Keys.Select(AddressOf KeycodeToKeyString))
     End Sub
 End Class
