@@ -66,7 +66,8 @@ Module Options
 
         strTemp = Space(nSize)
 
-        lRet = GetPrivateProfileString(strSection, strKey, DefaultVal, strTemp, nSize, Application.StartupPath + "\cursorlock.ini")
+        ' Str writes the default with "." whatever the culture, so Val below reads it back whole.
+        lRet = GetPrivateProfileString(strSection, strKey, Str(DefaultVal), strTemp, nSize, Application.StartupPath + "\cursorlock.ini")
         strTemp = Trim(strTemp)
         strTemp = Replace(strTemp, Chr(0), "")
         ' Val reads a leading number with "." as the decimal sign whatever the culture, and gives

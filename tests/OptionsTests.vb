@@ -12,6 +12,19 @@ Public Class OptionsTests
     End Sub
 
     <Fact>
+    Public Sub AFractionalDefaultKeepsItsFractionInAnyCulture()
+        WriteIni("[D]", "Half=0.25")
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Equal(0.5, Options.ReadCfgFloat("D", "Missing", 0.5, 0, 1))
+            Assert.Equal(0.25, Options.ReadCfgFloat("D", "Half", 0.5, 0, 1))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub BooleansAreNonzeroNumbers()
         WriteIni("[D]", "One=1", "Zero=0", "Five=5", "Word=true")
         Assert.True(Options.ReadCfgBool("D", "One"))
