@@ -24,7 +24,7 @@ Module Options
         Dim buf As String
         Dim bufLen As Integer
         Dim retval As Short
-        buf = New String(Chr(0), 255)
+        buf = New String(Chr(0), 32767)
         bufLen = Len(buf)
         retval = GetPrivateProfileSectionNames(buf, bufLen, Application.StartupPath + "\cursorlock.ini")
         buf = Left$(buf, retval)
@@ -90,7 +90,7 @@ Module Options
     ''' DefaultVal.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()> Public Function ReadCfgInt(ByVal strSection As String, ByVal strKey As String, Optional ByRef DefaultVal As Short = 0, Optional ByRef Min As Short = 0, Optional ByRef Max As Short = 0) As Short
-        Dim lRet As Short
+        Dim lRet As Integer
         If (Len(DefaultVal) = 0) Then
             DefaultVal = 5
         End If
@@ -155,13 +155,14 @@ Module Options
         ReadCfgDbl = lRet
     End Function
     ''' <summary>
-    ''' A missing key reads as 255.
+    ''' A missing key, or a value outside 0 to 255, reads as 255.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()> Public Function ReadCfgByte(ByRef strSection As String, ByRef strKey As String) As Byte
-        Dim lRet As Byte
+        Dim lRet As Integer
         Dim nSize As Integer = 255
 
         lRet = GetPrivateProfileInt(strSection, strKey, nSize, Application.StartupPath + "\cursorlock.ini")
+        If lRet < 0 Or lRet > 255 Then lRet = nSize
         ReadCfgByte = lRet
     End Function
     <System.Diagnostics.DebuggerStepThrough()> Public Function ReadCfgBool(ByRef strSection As String, ByRef strKey As String, Optional ByRef DefaultVal As Boolean = 0) As Boolean
