@@ -300,6 +300,7 @@ Partial Public Class frmSetup
             txtOpenProgram.Enabled = True
             cmdOpenProgram.Enabled = True
             chkOpenProgramArgs.Enabled = True
+            EnableCheckbox(chkOpenProgramArgs)
             txtOpenProgramArgs.Enabled = True
 
             'If Text box is empty set pink
@@ -314,6 +315,7 @@ Partial Public Class frmSetup
             txtOpenProgram.Enabled = False
             cmdOpenProgram.Enabled = False
             chkOpenProgramArgs.Enabled = False
+            DisableCheckbox(chkOpenProgramArgs)
             txtOpenProgramArgs.Enabled = False
 
             ' A gray background distinguishes a disabled path box from the pink of an empty or
@@ -389,7 +391,7 @@ Partial Public Class frmSetup
                 ' A path inside the startup folder is cut to a relative one. For example, with
                 ' startup folder C:\App, C:\App\logs\a.txt becomes logs\a.txt. Setting Text
                 ' re-enters this handler, which then validates the shorter text.
-                If Path.GetDirectoryName(sLog).StartsWith(Application.StartupPath) Then
+                If (Path.GetDirectoryName(sLog) & "\").StartsWith(Application.StartupPath & "\") Then
                     txtLog.Text = sLog.Replace(Application.StartupPath & "\", "")
                 ElseIf Len(Path.GetFileName(sLog)) = 0 Then 'Reject filenames without filename
                     txtLog.BackColor = Color.Pink

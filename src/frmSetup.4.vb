@@ -235,7 +235,7 @@ Partial Public Class frmSetup
             txtOpenProgramArgs.BackColor = System.Drawing.SystemColors.Control
         Else
             txtOpenProgramArgs.Enabled = True
-            If Len(txtOpenProgramArgs.Text) = 0 Then
+            If Len(Trim(txtOpenProgramArgs.Text)) = 0 Then
                 txtOpenProgramArgs.BackColor = Color.Pink
                 IsOpenProgramArgsValid = False
             Else
@@ -254,7 +254,7 @@ Partial Public Class frmSetup
         Else
             txtLockProgram.Enabled = True
             cmdLockProgram.Enabled = True
-            If Len(txtLockProgram.Text) = 0 Then
+            If Not System.IO.File.Exists(txtLockProgram.Text) Then
                 txtLockProgram.BackColor = Color.Pink
                 IsLockProgramValid = False
             Else
