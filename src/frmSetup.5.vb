@@ -18,7 +18,7 @@ Partial Public Class frmSetup
     End Function
 
     <DllImport("user32", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)> _
-    Public Shared Function ClipCursor(ByVal lpRect As Long) As Long
+    Public Shared Function ClipCursor(ByVal lpRect As IntPtr) As Integer
     End Function
 
 
@@ -106,9 +106,9 @@ Partial Public Class frmSetup
                     ' did not start.
                     procs(j).Kill()
                 Next
-                ' A killed process cannot release its cursor clip, so passing 0 here frees the
-                ' cursor for the whole desktop.
-                ClipCursor(0)
+                ' A killed process cannot release its cursor clip, so passing a null pointer here
+                ' frees the cursor for the whole desktop.
+                ClipCursor(IntPtr.Zero)
                 SelfTestLockProc = Nothing
             End If
         End If

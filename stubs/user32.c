@@ -3,4 +3,4 @@
    posted to a thread goes nowhere (0, as Windows returns for a thread without a message queue),
    and freeing the cursor succeeds at once. */
 int PostThreadMessageA(int thread, int msg, int wparam, int lparam) { return 0; }
-long long ClipCursor(long long rect) { return 1; }
+int ClipCursor(const void *rect) { return 1; }
