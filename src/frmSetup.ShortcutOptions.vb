@@ -521,7 +521,7 @@ Partial Public Class frmSetup
         SetHelp("DefCloseAfterLock")
     End Sub
 
-    Private Sub lblPollRate_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblDefPollRate.MouseHover
+    Private Sub lblDefPollRate_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblDefPollRate.MouseHover
         SetHelp("DefPollRate")
     End Sub
 
