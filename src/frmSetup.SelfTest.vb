@@ -70,7 +70,7 @@ Partial Public Class frmSetup
         ElseIf SelfTestLockProc IsNot Nothing Then
             ' Polling stops first so QuerySelfTest cannot uncheck the box while the lock program
             ' is being shut down.
-            SelfTestTimer.Change(-1, -1)
+            SelfTestTimer.Change(Timeout.Infinite, Timeout.Infinite)
 
             Dim prThread As ProcessThread
 
@@ -131,7 +131,7 @@ Partial Public Class frmSetup
             ' this triggers finds no process and skips the shutdown path.
             SelfTestLockProc = Nothing
             chkSelfTest.Checked = False
-            SelfTestTimer.Change(-1, -1)
+            SelfTestTimer.Change(Timeout.Infinite, Timeout.Infinite)
         End If
     End Sub
 
@@ -164,7 +164,7 @@ Partial Public Class frmSetup
                     Dim wParam As Integer = m.WParam.ToInt32
 
                     ' Ignore modifier keys
-                    If wParam = 18 Then ' ALT
+                    If wParam = Keys.Menu Then ' ALT
                         AltMod = True
                         HotkeyLocked = False
                     Else
@@ -179,16 +179,16 @@ Partial Public Class frmSetup
                     Dim wParam As Integer = m.WParam.ToInt32
 
                     ' Ignore modifier keys
-                    If wParam = 91 Or wParam = 92 Then ' WIN (Left Or Right)
+                    If wParam = Keys.LWin Or wParam = Keys.RWin Then ' WIN (Left Or Right)
                         WinMod = True
                         HotkeyLocked = False
-                    ElseIf wParam = 17 Then ' CTRL
+                    ElseIf wParam = Keys.ControlKey Then ' CTRL
                         CtrlMod = True
                         HotkeyLocked = False
-                    ElseIf wParam = 16 Then ' SHIFT 
+                    ElseIf wParam = Keys.ShiftKey Then ' SHIFT 
                         ShiftMod = True
                         HotkeyLocked = False
-                    ElseIf wParam = 18 Then ' ALT
+                    ElseIf wParam = Keys.Menu Then ' ALT
                         AltMod = True
                         HotkeyLocked = False
                     Else
@@ -203,13 +203,13 @@ Partial Public Class frmSetup
                     Dim wParam As Integer = m.WParam.ToInt32
 
                     ' reset modifier flags when modifier keys are released
-                    If wParam = 17 Then ' CTRL
+                    If wParam = Keys.ControlKey Then ' CTRL
                         CtrlMod = False
-                    ElseIf wParam = 16 Then ' SHIFT 
+                    ElseIf wParam = Keys.ShiftKey Then ' SHIFT 
                         ShiftMod = False
-                    ElseIf wParam = 18 Then ' ALT 
+                    ElseIf wParam = Keys.Menu Then ' ALT 
                         AltMod = False
-                    ElseIf wParam = 91 Or wParam = 92 Then ' WIN (Left Or Right)
+                    ElseIf wParam = Keys.LWin Or wParam = Keys.RWin Then ' WIN (Left Or Right)
                         WinMod = False
                     End If
 
@@ -217,7 +217,7 @@ Partial Public Class frmSetup
                     Dim wParam As Integer = m.WParam.ToInt32
 
                     ' reset modifier flags when modifier keys are released
-                    If wParam = 18 Then ' ALT
+                    If wParam = Keys.Menu Then ' ALT
                         AltMod = False
                     End If
                 Case Else

@@ -14,9 +14,9 @@ Partial Public Class frmSetup
         Dim ProgramInfo As FileVersionInfo
         Dim ShortcutName As String
 
-        ' CheckState 1 is Checked. The locked program supplies the icon and name when its box is
-        ' ticked; otherwise the program to open does.
-        If chkLockProgram.CheckState = 1 Then
+        ' The locked program supplies the icon and name when its box is ticked; otherwise the
+        ' program to open does.
+        If chkLockProgram.CheckState = CheckState.Checked Then
             ProgramPath = Trim(txtLockProgram.Text)
         Else
             ProgramPath = Trim(txtOpenProgram.Text)
@@ -228,9 +228,9 @@ Partial Public Class frmSetup
     End Sub
 
     Private Sub chkOpenProgramArgs_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkOpenProgramArgs.CheckStateChanged
-        ' Any state other than Checked (1), including Indeterminate, disables the box. The
-        ' validity flag keeps its last value while disabled.
-        If chkOpenProgramArgs.CheckState <> 1 Then
+        ' Any state other than Checked, including Indeterminate, disables the box. The validity
+        ' flag keeps its last value while disabled.
+        If chkOpenProgramArgs.CheckState <> CheckState.Checked Then
             txtOpenProgramArgs.Enabled = False
             txtOpenProgramArgs.BackColor = System.Drawing.SystemColors.Control
         Else
@@ -247,7 +247,7 @@ Partial Public Class frmSetup
     End Sub
 
     Private Sub chkLockProgram_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkLockProgram.CheckStateChanged
-        If chkLockProgram.CheckState <> 1 Then
+        If chkLockProgram.CheckState <> CheckState.Checked Then
             txtLockProgram.Enabled = False
             cmdLockProgram.Enabled = False
             txtLockProgram.BackColor = System.Drawing.SystemColors.Control
@@ -391,9 +391,8 @@ Partial Public Class frmSetup
     End Sub
 
     Private Sub chkLockRegion_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkLockRegion.CheckStateChanged
-        ' 0 is Unchecked and 2 is Indeterminate, so the region list is usable only when fully
-        ' checked.
-        If chkLockRegion.CheckState = 2 Or chkLockRegion.CheckState = 0 Then
+        ' The region list is usable only when fully checked.
+        If chkLockRegion.CheckState = CheckState.Indeterminate Or chkLockRegion.CheckState = CheckState.Unchecked Then
             cmbLockRegion.Enabled = False
         Else
             cmbLockRegion.Enabled = True
