@@ -26,7 +26,7 @@ Module Options
         Dim retval As Short
         buf = New String(Chr(0), 32767)
         bufLen = Len(buf)
-        retval = GetPrivateProfileSectionNames(buf, bufLen, Application.StartupPath + "\cursorlock.ini")
+        retval = GetPrivateProfileSectionNames(buf, bufLen, Application.StartupPath + "\" + FName)
         buf = Left$(buf, retval)
 
         GetIniSections = Split(buf, Chr(0))
@@ -39,12 +39,11 @@ Module Options
     ''' most 254 characters.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()> Public Function ReadCfg(ByRef strSection As String, ByRef strKey As String, Optional ByRef DefaultVal As String = "") As String
-        Dim lRet As Object
         Dim nSize As Integer = 255
         Dim strTemp As String
         strTemp = Space(nSize)
 
-        lRet = GetPrivateProfileString(strSection, strKey, DefaultVal, strTemp, nSize, Application.StartupPath + "\cursorlock.ini")
+        GetPrivateProfileString(strSection, strKey, DefaultVal, strTemp, nSize, Application.StartupPath + "\" + FName)
         strTemp = Trim(strTemp)
         ' The API writes a null after the value and leaves the rest of the space padding, so both
         ' have to be removed.
@@ -59,7 +58,6 @@ Module Options
     ''' value.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()> Public Function ReadCfgFloat(ByRef strSection As String, ByRef strKey As String, Optional ByRef DefaultVal As Double = 0, Optional ByRef Min As Double = 0, Optional ByRef Max As Double = 0) As Double
-        Dim lRet As Object
         Dim nSize As Integer = 255
         Dim strTemp As String
         Dim fTemp As Double
@@ -67,7 +65,7 @@ Module Options
         strTemp = Space(nSize)
 
         ' Str writes the default with "." whatever the culture, so Val below reads it back whole.
-        lRet = GetPrivateProfileString(strSection, strKey, Str(DefaultVal), strTemp, nSize, Application.StartupPath + "\cursorlock.ini")
+        GetPrivateProfileString(strSection, strKey, Str(DefaultVal), strTemp, nSize, Application.StartupPath + "\" + FName)
         strTemp = Trim(strTemp)
         strTemp = Replace(strTemp, Chr(0), "")
         ' Val reads a leading number with "." as the decimal sign whatever the culture, and gives
@@ -95,7 +93,7 @@ Module Options
             DefaultVal = 5
         End If
 
-        lRet = GetPrivateProfileInt(strSection, strKey, DefaultVal, Application.StartupPath + "\cursorlock.ini")
+        lRet = GetPrivateProfileInt(strSection, strKey, DefaultVal, Application.StartupPath + "\" + FName)
 
         'need some checks else it will stay hidden
         If lRet < Min And Not IsNothing(Min) Then
@@ -117,7 +115,7 @@ Module Options
             DefaultVal = 1
         End If
 
-        lRet = GetPrivateProfileInt(strSection, strKey, DefaultVal, Application.StartupPath + "\cursorlock.ini")
+        lRet = GetPrivateProfileInt(strSection, strKey, DefaultVal, Application.StartupPath + "\" + FName)
 
         'need some checks else it will stay hidden
         If lRet < Min And Not IsNothing(Min) Then
@@ -141,7 +139,7 @@ Module Options
             DefaultVal = 1
         End If
 
-        lRet = GetPrivateProfileInt(strSection, strKey, DefaultVal, Application.StartupPath + "\cursorlock.ini")
+        lRet = GetPrivateProfileInt(strSection, strKey, DefaultVal, Application.StartupPath + "\" + FName)
 
         'need some checks else it will stay hidden
         If lRet < Min And Not IsNothing(Min) Then
@@ -159,45 +157,38 @@ Module Options
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()> Public Function ReadCfgByte(ByRef strSection As String, ByRef strKey As String) As Byte
         Dim lRet As Integer
-        Dim nSize As Integer = 255
+        Dim DefaultVal As Integer = 255
 
-        lRet = GetPrivateProfileInt(strSection, strKey, nSize, Application.StartupPath + "\cursorlock.ini")
-        If lRet < 0 Or lRet > 255 Then lRet = nSize
+        lRet = GetPrivateProfileInt(strSection, strKey, DefaultVal, Application.StartupPath + "\" + FName)
+        If lRet < 0 Or lRet > 255 Then lRet = DefaultVal
         ReadCfgByte = lRet
     End Function
     <System.Diagnostics.DebuggerStepThrough()> Public Function ReadCfgBool(ByRef strSection As String, ByRef strKey As String, Optional ByRef DefaultVal As Boolean = 0) As Boolean
         Dim lRet As Boolean
-        Dim nSize As Integer = 255
-        Dim strTemp As String
-        strTemp = Application.StartupPath + "\cursorlock.ini"
         ' True is -1 in VB, so negating it sends 1 for True and 0 for False; any nonzero number in
         ' the file reads as True, and text such as "true" reads as False.
-        lRet = GetPrivateProfileInt(strSection, strKey, -DefaultVal, strTemp)
+        lRet = GetPrivateProfileInt(strSection, strKey, -DefaultVal, Application.StartupPath + "\" + FName)
         ReadCfgBool = lRet
     End Function
     <System.Diagnostics.DebuggerStepThrough()> Public Sub WriteCfg(ByRef strSection As String, ByRef strKey As String, ByRef strValue As String)
-        Dim lRet As Int16
-
         ' Nothing as strValue deletes the key and Nothing as strKey deletes the whole section; the
         ' file and section are created when absent.
-        lRet = WritePrivateProfileString(strSection, strKey, strValue, Application.StartupPath + "\cursorlock.ini")
+        WritePrivateProfileString(strSection, strKey, strValue, Application.StartupPath + "\" + FName)
     End Sub
     <System.Diagnostics.DebuggerStepThrough()> Public Function ReadCfgSection(ByVal strSection As String) As String
-        Dim lRet As Object
         Dim strTemp As String
         strTemp = Space(32767)
 
         ' The result lists key=value entries each ending in a null, with an extra null at the end,
         ' for example "a=1\0b=2\0\0"; Trim drops only the space padding, so callers split on
         ' Chr(0).
-        lRet = GetPrivateProfileSection(strSection, strTemp, 32767, Application.StartupPath + "\cursorlock.ini")
+        GetPrivateProfileSection(strSection, strTemp, 32767, Application.StartupPath + "\" + FName)
         strTemp = Trim(strTemp)
         ReadCfgSection = strTemp
     End Function
 	<System.Diagnostics.DebuggerStepThrough()> Public Sub WriteCfgSection(ByVal strSection As String, ByVal strValue As String)
-        Dim lRet As Object
         ' This replaces every key in the section with strValue, which must use the same
         ' null-separated key=value form that ReadCfgSection returns.
-        lRet = WritePrivateProfileSection(strSection, strValue, Application.StartupPath + "\cursorlock.ini")
+        WritePrivateProfileSection(strSection, strValue, Application.StartupPath + "\" + FName)
     End Sub
 End Module
