@@ -22,12 +22,12 @@ Partial Public Class frmSetup
         Try ' to retrieve and display version info.
             Dim FVInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(Application.ExecutablePath)
             'Find Locker Version 
-            Dim MultiVer() As String = FVInfo.ProductVersion.Split(CType(".", Char))
+            Dim MultiVer() As String = FVInfo.ProductVersion.Split("."c)
             ' The locker version comes from this executable's ProductVersion, and the setup
             ' version from its FileVersion. Only the first two parts are shown.
             lblPVersion.Text = "Cursor Lock Version: " & MultiVer(0) & "." & MultiVer(1)
             'Find Setup Version
-            Dim SetupVer() As String = FVInfo.FileVersion.Split(CType(".", Char))
+            Dim SetupVer() As String = FVInfo.FileVersion.Split("."c)
             lblSVersion.Text = "Setup Version: " & SetupVer(0) & "." & SetupVer(1)
 
             'Find Lock Version
