@@ -9,7 +9,7 @@ Partial Public Class frmSetup
         Dim ProgramPath As String
         Dim ShortcutText As String
         Dim wshShell
-        Dim UrlShortcut
+        Dim oShortcut
         Dim ShortcutLink As String
         Dim ProgramInfo As FileVersionInfo
         Dim ShortcutName As String
@@ -55,22 +55,22 @@ Partial Public Class frmSetup
                 ' so every member below is resolved at run time and any failure lands in the
                 ' Catch.
                 wshShell = CreateObject("WScript.Shell")
-                UrlShortcut = wshShell.CreateShortcut(ShortcutLink)
+                oShortcut = wshShell.CreateShortcut(ShortcutLink)
 
                 ' This is the same argument string the test button passes, so a saved shortcut
                 ' behaves as the test did.
-                UrlShortcut.Arguments = ShortcutText
+                oShortcut.Arguments = ShortcutText
                 ' Every shortcut starts the locking tool, never the chosen program; that program
                 ' only lends its name and icon.
-                UrlShortcut.TargetPath = LockingAppPath
+                oShortcut.TargetPath = LockingAppPath
                 ' Icon index 0 is the first icon in the chosen program's file.
-                UrlShortcut.IconLocation = ProgramPath & ", 0"
+                oShortcut.IconLocation = ProgramPath & ", 0"
 
                 ' Uses the suggested name, not the file name picked in the dialog, e.g. "Notepad
                 ' (CursorLock)".
-                UrlShortcut.Description = System.IO.Path.GetFileNameWithoutExtension(ShortcutName)
-                UrlShortcut.WorkingDirectory = Application.StartupPath
-                UrlShortcut.Save()
+                oShortcut.Description = System.IO.Path.GetFileNameWithoutExtension(ShortcutName)
+                oShortcut.WorkingDirectory = Application.StartupPath
+                oShortcut.Save()
             Catch ex As Exception
                 MsgBox("There was an error creating the shortcut. You may have to make it manually." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Exclamation, "Cannot Create Shortcut")
             End Try
@@ -82,7 +82,7 @@ Partial Public Class frmSetup
     ''' </summary>
     Sub CreateUserShortcut()
         Dim wshShell
-        Dim oUrlLink
+        Dim oShortcut
         Dim ShortcutLink As String
         Dim ShortcutText As String
         Dim ShortcutName As String
@@ -107,15 +107,15 @@ Partial Public Class frmSetup
 
             Try
                 wshShell = CreateObject("WScript.Shell")
-                oUrlLink = wshShell.CreateShortcut(ShortcutLink)
-                oUrlLink.Arguments = ShortcutText
-                oUrlLink.TargetPath = LockingAppPath
+                oShortcut = wshShell.CreateShortcut(ShortcutLink)
+                oShortcut.Arguments = ShortcutText
+                oShortcut.TargetPath = LockingAppPath
                 ' Index 0 here and index 1 in the unlock shortcut give the two kinds of shortcut
                 ' different icons from the same file.
-                oUrlLink.IconLocation = LockingAppPath & ", 0"
-                oUrlLink.Description = System.IO.Path.GetFileNameWithoutExtension(ShortcutName)
-                oUrlLink.WorkingDirectory = Application.StartupPath
-                oUrlLink.Save()
+                oShortcut.IconLocation = LockingAppPath & ", 0"
+                oShortcut.Description = System.IO.Path.GetFileNameWithoutExtension(ShortcutName)
+                oShortcut.WorkingDirectory = Application.StartupPath
+                oShortcut.Save()
             Catch ex As Exception
                 MsgBox("There was an error creating the shortcut. You may have to make it manually." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Exclamation, "Cannot Create Shortcut")
             End Try
@@ -127,7 +127,7 @@ Partial Public Class frmSetup
     ''' </summary>
     Sub CreateUnlockShortcut()
         Dim wshShell
-        Dim oUrlLink
+        Dim oShortcut
         Dim ShortcutLink As String
         Dim ShortcutText As String
         Dim ShortcutName As String
@@ -143,13 +143,13 @@ Partial Public Class frmSetup
 
             Try
                 wshShell = CreateObject("WScript.Shell")
-                oUrlLink = wshShell.CreateShortcut(ShortcutLink)
-                oUrlLink.Arguments = ShortcutText
-                oUrlLink.TargetPath = LockingAppPath
-                oUrlLink.IconLocation = LockingAppPath & ", 1"
-                oUrlLink.Description = System.IO.Path.GetFileNameWithoutExtension(ShortcutName)
-                oUrlLink.WorkingDirectory = Application.StartupPath
-                oUrlLink.Save()
+                oShortcut = wshShell.CreateShortcut(ShortcutLink)
+                oShortcut.Arguments = ShortcutText
+                oShortcut.TargetPath = LockingAppPath
+                oShortcut.IconLocation = LockingAppPath & ", 1"
+                oShortcut.Description = System.IO.Path.GetFileNameWithoutExtension(ShortcutName)
+                oShortcut.WorkingDirectory = Application.StartupPath
+                oShortcut.Save()
             Catch ex As Exception
                 MsgBox("There was an error creating the shortcut. You may have to make it manually." & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Exclamation, "Cannot Create Shortcut")
             End Try
