@@ -31,7 +31,7 @@ Partial Public Class frmSetup
             ' program starts.
             SaveOptions()
 
-            Dim lp As ProcessStartInfo
+            Dim StartInfo As ProcessStartInfo
             Dim args As String
             If chkPollRate.CheckState = CheckState.Checked Then
                 args = args + " /R:" & udPollRate.Value
@@ -44,17 +44,17 @@ Partial Public Class frmSetup
             End If
 
 
-            lp = New ProcessStartInfo()
-            lp.UseShellExecute = False
+            StartInfo = New ProcessStartInfo()
+            StartInfo.UseShellExecute = False
             ' With poll rate 50, region index 2 and force lock, the arguments become ' /A:"<this
             ' exe>" /R:50 /M:2 /F /T'. Concatenating onto an unset args gives an empty string, so
             ' with no options only /A and /T remain.
-            lp.Arguments = " /A:""" & Application.ExecutablePath & """" & args & " /T"
+            StartInfo.Arguments = " /A:""" & Application.ExecutablePath & """" & args & " /T"
 
-            lp.FileName = LockingAppPath
+            StartInfo.FileName = LockingAppPath
 
             Try
-                SelfTestLockProc = Process.Start(lp)
+                SelfTestLockProc = Process.Start(StartInfo)
 
                 If SelfTestLockProc IsNot Nothing Then
                     ' Only a started process turns on the 200 ms QuerySelfTest polling.
